@@ -31,18 +31,18 @@ Partial Class frmCajaInicial
         Me.fr_menu.Controls.Add(Me.Label1)
         Me.fr_menu.Controls.Add(Me.Label2)
         Me.fr_menu.Controls.Add(Me.txtCajaInicial)
-        Me.fr_menu.Location = New System.Drawing.Point(8, 12)
+        Me.fr_menu.Location = New System.Drawing.Point(0, 115)
         Me.fr_menu.Name = "fr_menu"
         Me.fr_menu.Padding = New System.Windows.Forms.Padding(16)
-        Me.fr_menu.Size = New System.Drawing.Size(20, 24)
+        Me.fr_menu.Size = New System.Drawing.Size(1146, 390)
         Me.fr_menu.TabIndex = 28
         '
         'Label1
         '
         Me.Label1.Font = New System.Drawing.Font("Microsoft Sans Serif", 20.0!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.Label1.Location = New System.Drawing.Point(48, 52)
+        Me.Label1.Location = New System.Drawing.Point(46, 34)
         Me.Label1.Name = "Label1"
-        Me.Label1.Size = New System.Drawing.Size(56, 60)
+        Me.Label1.Size = New System.Drawing.Size(1054, 92)
         Me.Label1.TabIndex = 64
         Me.Label1.Text = "Caja inicial en efectivo"
         '
@@ -51,9 +51,9 @@ Partial Class frmCajaInicial
         Me.Label2.Font = New System.Drawing.Font("Microsoft Sans Serif", 24.0!, System.Drawing.FontStyle.Bold)
         Me.Label2.ForeColor = System.Drawing.Color.WhiteSmoke
         Me.Label2.ImeMode = System.Windows.Forms.ImeMode.NoControl
-        Me.Label2.Location = New System.Drawing.Point(80, 84)
+        Me.Label2.Location = New System.Drawing.Point(917, 172)
         Me.Label2.Name = "Label2"
-        Me.Label2.Size = New System.Drawing.Size(88, 92)
+        Me.Label2.Size = New System.Drawing.Size(138, 138)
         Me.Label2.TabIndex = 96
         Me.Label2.Text = "€"
         Me.Label2.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
@@ -61,9 +61,9 @@ Partial Class frmCajaInicial
         'txtCajaInicial
         '
         Me.txtCajaInicial.Font = New System.Drawing.Font("Microsoft Sans Serif", 35.0!, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
-        Me.txtCajaInicial.Location = New System.Drawing.Point(120, 124)
+        Me.txtCajaInicial.Location = New System.Drawing.Point(138, 172)
         Me.txtCajaInicial.Name = "txtCajaInicial"
-        Me.txtCajaInicial.Size = New System.Drawing.Size(128, 132)
+        Me.txtCajaInicial.Size = New System.Drawing.Size(756, 138)
         Me.txtCajaInicial.TabIndex = 136
         Me.txtCajaInicial.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
         '
@@ -72,9 +72,9 @@ Partial Class frmCajaInicial
         Me.fr_SeparacionH2.BackColor = System.Drawing.Color.Black
         Me.fr_SeparacionH2.Controls.Add(Me.cmd_Salir)
         Me.fr_SeparacionH2.Controls.Add(Me.cmd_Aceptar)
-        Me.fr_SeparacionH2.Location = New System.Drawing.Point(144, 148)
+        Me.fr_SeparacionH2.Location = New System.Drawing.Point(0, 504)
         Me.fr_SeparacionH2.Name = "fr_SeparacionH2"
-        Me.fr_SeparacionH2.Size = New System.Drawing.Size(152, 156)
+        Me.fr_SeparacionH2.Size = New System.Drawing.Size(1146, 183)
         Me.fr_SeparacionH2.TabIndex = 160
         '
         'cmd_Salir
@@ -84,9 +84,9 @@ Partial Class frmCajaInicial
         Me.cmd_Salir.Font = New System.Drawing.Font("Microsoft Sans Serif", 14.0!)
         Me.cmd_Salir.Image = CType(resources.GetObject("cmd_Salir.Image"), System.Drawing.Image)
         Me.cmd_Salir.ImeMode = System.Windows.Forms.ImeMode.NoControl
-        Me.cmd_Salir.Location = New System.Drawing.Point(176, 180)
+        Me.cmd_Salir.Location = New System.Drawing.Point(596, 34)
         Me.cmd_Salir.Name = "cmd_Salir"
-        Me.cmd_Salir.Size = New System.Drawing.Size(184, 188)
+        Me.cmd_Salir.Size = New System.Drawing.Size(504, 115)
         Me.cmd_Salir.TabIndex = 192
         Me.cmd_Salir.UseVisualStyleBackColor = False
         '
@@ -98,9 +98,9 @@ Partial Class frmCajaInicial
         Me.cmd_Aceptar.Image = CType(resources.GetObject("cmd_Aceptar.Image"), System.Drawing.Image)
         Me.cmd_Aceptar.ImageAlign = System.Drawing.ContentAlignment.MiddleLeft
         Me.cmd_Aceptar.ImeMode = System.Windows.Forms.ImeMode.NoControl
-        Me.cmd_Aceptar.Location = New System.Drawing.Point(216, 220)
+        Me.cmd_Aceptar.Location = New System.Drawing.Point(46, 34)
         Me.cmd_Aceptar.Name = "cmd_Aceptar"
-        Me.cmd_Aceptar.Size = New System.Drawing.Size(224, 228)
+        Me.cmd_Aceptar.Size = New System.Drawing.Size(504, 115)
         Me.cmd_Aceptar.TabIndex = 232
         Me.cmd_Aceptar.Text = "Continuar"
         Me.cmd_Aceptar.UseVisualStyleBackColor = False
@@ -109,9 +109,9 @@ Partial Class frmCajaInicial
         '
         Me.fr_SeparacionH1.BackColor = System.Drawing.Color.Black
         Me.fr_SeparacionH1.Controls.Add(Me.lblTitulo)
-        Me.fr_SeparacionH1.Location = New System.Drawing.Point(240, 244)
+        Me.fr_SeparacionH1.Location = New System.Drawing.Point(0, 0)
         Me.fr_SeparacionH1.Name = "fr_SeparacionH1"
-        Me.fr_SeparacionH1.Size = New System.Drawing.Size(248, 252)
+        Me.fr_SeparacionH1.Size = New System.Drawing.Size(1146, 115)
         Me.fr_SeparacionH1.TabIndex = 256
         '
         'lblTitulo
@@ -119,9 +119,9 @@ Partial Class frmCajaInicial
         Me.lblTitulo.Font = New System.Drawing.Font("Microsoft Sans Serif", 16.0!, System.Drawing.FontStyle.Bold)
         Me.lblTitulo.ForeColor = System.Drawing.Color.WhiteSmoke
         Me.lblTitulo.ImeMode = System.Windows.Forms.ImeMode.NoControl
-        Me.lblTitulo.Location = New System.Drawing.Point(272, 276)
+        Me.lblTitulo.Location = New System.Drawing.Point(0, 0)
         Me.lblTitulo.Name = "lblTitulo"
-        Me.lblTitulo.Size = New System.Drawing.Size(280, 284)
+        Me.lblTitulo.Size = New System.Drawing.Size(1146, 115)
         Me.lblTitulo.TabIndex = 288
         Me.lblTitulo.Text = "Introduzca la caja inicial"
         Me.lblTitulo.TextAlign = System.Drawing.ContentAlignment.MiddleCenter
@@ -130,12 +130,12 @@ Partial Class frmCajaInicial
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(220.0!, 220.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Dpi
-        Me.ClientSize = New System.Drawing.Size(308, 312)
+        Me.ClientSize = New System.Drawing.Size(1146, 688)
         Me.Controls.Add(Me.fr_menu)
         Me.Controls.Add(Me.fr_SeparacionH2)
         Me.Controls.Add(Me.fr_SeparacionH1)
         Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
-        Me.MinimumSize = New System.Drawing.Size(316, 320)
+        Me.MinimumSize = New System.Drawing.Size(1146, 688)
         Me.Name = "frmCajaInicial"
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
         Me.Text = "€"

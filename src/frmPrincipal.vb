@@ -92,7 +92,7 @@ Public Class frmPrincipal
 
     End Sub
 
-    Private Sub Bandera_Click(sender As Object, e As EventArgs)
+    Private Sub Bandera_Click(sender As Object, e As EventArgs) Handles Bandera.Click
         'Si existe el manual de la pantalla lo abrimos
         If System.IO.File.Exists(System.Windows.Forms.Application.StartupPath & "\Manual\" & LCase(Replace(lblTitulo.Text, " ", "")) & ".pdf") Then
 
@@ -101,6 +101,26 @@ Public Class frmPrincipal
 
         End If
 
+    End Sub
+
+    'Pide el empleado y la caja inicial del día, la guarda y la muestra
+    Private Sub ct_inicial_Click(sender As Object, e As EventArgs) Handles ct_inicial.Click
+        Dim frmEmpleado As New frmSelEmpleado(bd, ut)
+        If frmEmpleado.ShowDialog() <> DialogResult.OK Then Exit Sub
+        Dim frmCaja As New frmCajaInicial(bd, ut, numDecimalesEnteros)
+        If frmCaja.ShowDialog() = DialogResult.Yes Then
+            GuardarCajaInicial(frmEmpleado.codEmpleadoSel, frmCaja.cajaInicial)
+            CargarCajaInicial()
+        End If
+    End Sub
+
+    'Pide el empleado que cierra, graba el cierre, muestra el ticket y confirma la transacción
+    Private Sub cmdCerrarCaja_Click(sender As Object, e As EventArgs)
+        Dim frmEmpleado As New frmSelEmpleado(bd, ut)
+        If frmEmpleado.ShowDialog() <> DialogResult.OK Then Exit Sub
+        Dim numCierre As Long = devolverCodigoObs(frmEmpleado.codEmpleadoSel)
+        ImprimirListadoCierre(numCierre)
+        bd.GrabacionBD("COMMIT TRANSACTION")
     End Sub
 
     Private Sub LimpiarCajaInicial()
@@ -170,11 +190,11 @@ Public Class frmPrincipal
                 txt_aux.Tag = CDbl(valor_aux)
                 Panel1.Controls.Add(txt_aux)
                 txt_aux.Location = Me.txtTipo_Aux.Location
-                If (numControles_Aux > 2 And (numControles_Aux = 3) = False) Then
+                If (numControles_Aux > 1) Then
                     Dim txtAnt As TextBox = Controls.Find("ct_valor_aux" & (numControles_Aux - 2), True)(0)
                     txt_aux.Top = txtAnt.Top + txtAnt.Height + 5
                     txt_aux.Left = txtAnt.Left
-                ElseIf (numControles_Aux = 3) Then
+                ElseIf (numControles_Aux = 1) Then
                     txt_aux.Top = Me.txtTipo_Aux.Top
                     txt_aux.Left = Me.txtTipo_Aux.Left + Me.txtTipo_Aux.Width + Me.lblTipo_Aux.Width + 10
                 End If
@@ -189,6 +209,7 @@ Public Class frmPrincipal
                 numControles_Aux += 1
             End If
         Next
+        txt_total.Text = ""
 
     End Sub
 
@@ -224,7 +245,7 @@ Public Class frmPrincipal
 
     Private Sub inicializo_Panel_Valores_Aux_Dinero(numControlesAux_Iniciales As Integer)
         Dim index_aux As Integer = 1
-        For index_aux = 1 To numControlesAux_Iniciales - 1
+        For index_aux = 0 To numControlesAux_Iniciales - 1
             Dim lblValor_Aux As New Label
             lblValor_Aux.Name = "lbl_moneda_aux" & index_aux
             lblValor_Aux.Text = "x " & index_aux + 1
@@ -240,11 +261,11 @@ Public Class frmPrincipal
             ct_valor_aux.Font = Me.txtValorAux.Font
             Panel2.Controls.Add(ct_valor_aux)
             ct_valor_aux.Location = Me.txtValorAux.Location
-            If (index_aux > 2 And (index_aux = 3) = False) Then
+            If (index_aux > 1) Then
                 Dim txtAnt As TextBox = Controls.Find("ct_moneda_aux" & (index_aux - 2), True)(0)
                 ct_valor_aux.Top = txtAnt.Top + txtAnt.Height + 5
                 ct_valor_aux.Left = txtAnt.Left
-            ElseIf (index_aux = 3) Then
+            ElseIf (index_aux = 1) Then
                 ct_valor_aux.Top = Me.txtValorAux.Top
                 ct_valor_aux.Left = Me.txtValorAux.Left + Me.txtValorAux.Width + Me.lbl_valorAux.Width + 10
             End If
@@ -279,6 +300,7 @@ Public Class frmPrincipal
     Private Sub Button3_Click(sender As System.Object, e As System.EventArgs) Handles Button3.Click
         txtNumMonedas.Text = ""
         Panel2.Visible = False
+        Panel1.Visible = True
     End Sub
 
     Private Sub Button4_Click(sender As System.Object, e As System.EventArgs) Handles Button4.Click
@@ -297,6 +319,7 @@ Public Class frmPrincipal
 
         Call cerrarControlesCC()
         Panel2.Visible = False
+        Panel1.Visible = True
 
     End Sub
 

@@ -148,7 +148,7 @@ Public Class frmSelEmpleado
                 ' button without an image.
                 If (consulta("foto_path").ToString.Length > 5) Then
                     If IO.File.Exists(Application.StartupPath & "\Imagenes\Usuarios\" & consulta("foto_path")) Then
-                        objPanel_Empleado.ImagenPictureBox = Image.FromFile(Application.StartupPath & "\Imagenes\Usuarios\" & consulta("foto_path"))
+                        objPanel_Empleado.ImagenPictureBox = Image.FromFile((Application.StartupPath & "\Imagenes\Usuarios\" & consulta("foto_path")).Replace("\", IO.Path.DirectorySeparatorChar))
                     End If
                 End If
             End If

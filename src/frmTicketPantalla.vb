@@ -57,25 +57,25 @@ Public Class frmTicketPantalla
 
         ' Tokens are split on single spaces, so doubled spaces produce empty tokens that still
         ' take one of the five positions.
-        If UBound(Split(secuencia, " ")) > 0 Then
+        If UBound(Split(secuencia, " ")) >= 0 Then
 
             sec1 = Split(secuencia, " ")(0)
 
         End If
 
-        If UBound(Split(secuencia, " ")) > 1 Then
+        If UBound(Split(secuencia, " ")) >= 1 Then
 
             sec2 = Split(secuencia, " ")(1)
 
         End If
 
-        If UBound(Split(secuencia, " ")) > 2 Then
+        If UBound(Split(secuencia, " ")) >= 2 Then
 
             sec3 = Split(secuencia, " ")(2)
 
         End If
 
-        If UBound(Split(secuencia, " ")) > 3 Then
+        If UBound(Split(secuencia, " ")) >= 3 Then
 
             sec4 = Split(secuencia, " ")(3)
 
