@@ -1,0 +1,94 @@
+Imports System.Reflection
+
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+' Lo que comparten las pruebas: bases nuevas junto al programa, filas de prueba, controles por nombre
+' y diálogos modales que se contestan solos.
+Module Ayuda
+
+    ' Copia las bases originales junto al programa (Application.StartupPath).
+    Sub PrepararBases()
+        For Each nombre In {"TPV.accdb", "Informes.accdb"}
+            File.Copy(Path.Combine(Application.StartupPath, "Originales", nombre), Path.Combine(Application.StartupPath, nombre), True)
+        Next
+    End Sub
+
+    Function Abrir() As ConexionBD.ConexionBD
+        Return ConexionBD.ConexionBD.AbrirConexion()
+    End Function
+
+    ' Graba filas en TPV.accdb por Insert_BD_Local, con sus valores en la cultura actual.
+    Sub Filas(tabla As String, ParamArray campos() As String)
+        Dim bd = Abrir()
+        For Each c In campos
+            bd.Insert_BD_Local(tabla, c, "")
+        Next
+        bd.conexion.Close()
+    End Sub
+
+    Function Valores(sql As String) As List(Of Object())
+        Dim bd = Abrir()
+        Dim r = bd.ConsultaBD_DataTableReader(sql)
+        Dim lista As New List(Of Object())
+        While r.Read()
+            Dim fila(r.FieldCount - 1) As Object
+            r.GetValues(fila)
+            lista.Add(fila)
+        End While
+        bd.conexion.Close()
+        Return lista
+    End Function
+
+    Function Ctl(Of T As Control)(padre As Control, nombre As String) As T
+        Return CType(padre.Controls.Find(nombre, True)(0), T)
+    End Function
+
+    ' Un Click como el del usuario en un control que no tiene PerformClick.
+    Sub Pulsar(c As Control)
+        GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, {EventArgs.Empty})
+    End Sub
+
+    Function Tecla(c As Control, k As Char) As Char
+        Dim e As New KeyPressEventArgs(k)
+        GetType(Control).GetMethod("OnKeyPress", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, {e})
+        Return e.KeyChar
+    End Function
+
+    ' Cuando se vea un formulario abierto de tipo T (o con el título dado), le aplica la acción una vez.
+    Sub AlAbrir(Of T As Form)(accion As Action(Of T), Optional titulo As String = Nothing)
+        Dim reloj As New Timer With {.Interval = 50}
+        AddHandler reloj.Tick, Sub()
+                                   Dim f = Application.OpenForms.OfType(Of T)().FirstOrDefault(Function(x) x.Visible AndAlso (titulo Is Nothing OrElse x.Text = titulo))
+                                   If f IsNot Nothing Then
+                                       reloj.Stop()
+                                       accion(f)
+                                   End If
+                               End Sub
+        reloj.Start()
+    End Sub
+
+    ' Elige en el selector el empleado cuyo botón empieza por nombre, escribe el PIN y acepta.
+    Sub ElegirEmpleado(f As frmSelEmpleado, nombre As String, Optional pin As String = "")
+        Dim etiqueta = Todos(f).OfType(Of Label)().First(Function(l) l.Text.StartsWith(nombre))
+        Pulsar(etiqueta)
+        Ctl(Of TextBox)(f, "txtPW").Text = pin
+        Ctl(Of Button)(f, "cmd_Aceptar").PerformClick()
+    End Sub
+
+    Function Todos(c As Control) As IEnumerable(Of Control)
+        Return c.Controls.Cast(Of Control)().SelectMany(Function(h) {h}.Concat(Todos(h)))
+    End Function
+
+    ' La ventana principal como la abre el programa.
+    Function Principal() As frmPrincipal
+        Dim f As New frmPrincipal()
+        f.Show()
+        Application.DoEvents()
+        Return f
+    End Function
+
+    Function Hoy() As String
+        Return Date.Now.ToString()
+    End Function
+
+End Module
