@@ -51,6 +51,9 @@ Public Class Listado
             nombre_negocio = IIf(IsDBNull(readerDatosNegocio(bd_field_valor)), "", readerDatosNegocio(bd_field_valor))
             nif = IIf(IsDBNull(readerDatosNegocio(bd_field_valor_aux)), "", readerDatosNegocio(bd_field_valor_aux))
         End If
+        ' Decimales de los importes del ticket, los mismos que muestra la pantalla
+        readerDatosNegocio = bd.ConsultaBD_DataTableReader("SELECT Mostrar_Decimales FROM Configuracion")
+        If readerDatosNegocio.Read Then num_decimales = IIf(IsDBNull(readerDatosNegocio("Mostrar_Decimales")), 2, readerDatosNegocio("Mostrar_Decimales"))
         Dim disco As String = _ut.disco_num
         Dim procesador As String = _ut.proc
         readerDatosNegocio = bd.ConsultaBD_DataTableReader(bd_select_licencia_actualizado_by_disco_proc & disco & procesador & bd_field_valor_right)

@@ -6,9 +6,11 @@ Imports System.Reflection
 ' y diálogos modales que se contestan solos.
 Module Ayuda
 
-    ' Copia las bases originales junto al programa (Application.StartupPath).
+    ' Copia las bases originales junto al programa (Application.StartupPath), en archivos nuevos: las
+    ' conexiones que dejó abiertas una prueba anterior siguen en los viejos.
     Sub PrepararBases()
         For Each nombre In {"TPV.accdb", "Informes.accdb"}
+            File.Delete(Path.Combine(Application.StartupPath, nombre))
             File.Copy(Path.Combine(Application.StartupPath, "Originales", nombre), Path.Combine(Application.StartupPath, nombre), True)
         Next
     End Sub
@@ -54,11 +56,11 @@ Module Ayuda
         Return e.KeyChar
     End Function
 
-    ' Cuando se vea un formulario abierto de tipo T (o con el título dado), le aplica la acción una vez.
-    Sub AlAbrir(Of T As Form)(accion As Action(Of T), Optional titulo As String = Nothing)
+    ' Cuando se vea un formulario abierto de tipo T (y que cumpla la condición), le aplica la acción una vez.
+    Sub AlAbrir(Of T As Form)(accion As Action(Of T), Optional condicion As Func(Of T, Boolean) = Nothing)
         Dim reloj As New Timer With {.Interval = 50}
         AddHandler reloj.Tick, Sub()
-                                   Dim f = Application.OpenForms.OfType(Of T)().FirstOrDefault(Function(x) x.Visible AndAlso (titulo Is Nothing OrElse x.Text = titulo))
+                                   Dim f = Application.OpenForms.OfType(Of T)().FirstOrDefault(Function(x) x.Visible AndAlso (condicion Is Nothing OrElse condicion(x)))
                                    If f IsNot Nothing Then
                                        reloj.Stop()
                                        accion(f)

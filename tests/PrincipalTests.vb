@@ -22,4 +22,66 @@ Public Class PrincipalTests
         End Using
     End Sub
 
+    Private Shared Function Caja(f As Form, valor As Double) As TextBox
+        Return Todos(f).OfType(Of TextBox)().First(Function(t) t.Name.StartsWith("ct_valor_aux") AndAlso CDbl(t.Tag) = valor)
+    End Function
+
+    <Fact>
+    Sub ContarPorValores()
+        PrepararBases()
+        Filas("vConsolidadoCargoTarjeta1", "FechaHora = " & Hoy() & ",Modo_Antiguo = B,DtntoTarj = 100,total = 100,")
+        Using f = Principal()
+            Dim cajas = Todos(f).OfType(Of TextBox)().Where(Function(t) t.Name.StartsWith("ct_valor_aux")).ToList()
+            Assert.Equal(15, cajas.Count)
+            ' Cada caja en su sitio: ninguna tapa a otra
+            Assert.Equal(15, cajas.Select(Function(t) t.Location).Distinct().Count())
+            Assert.Equal(ChrW(0), Tecla(Caja(f, 20), "a"c))
+            Assert.Equal("3"c, Tecla(Caja(f, 20), "3"c))
+            Caja(f, 20).Text = "3"
+            Caja(f, 0.5).Text = "2"
+            Assert.Equal(FormatNumber(61, 2), Ctl(Of TextBox)(f, "txt_total").Text)
+            Assert.Equal(FormatNumber(61, 2), Ctl(Of TextBox)(f, "ct_recuento").Text)
+            Assert.Equal(FormatNumber(161, 2), Ctl(Of TextBox)(f, "txtInicialEfectivo").Text)
+        End Using
+    End Sub
+
+    <Fact>
+    Sub MonedasNuevasGananSuCaja()
+        PrepararBases()
+        Using f = Principal()
+            Ctl(Of Button)(f, "Button2").PerformClick()
+            Assert.True(Ctl(Of Panel)(f, "Panel2").Visible)
+            Assert.False(Ctl(Of Panel)(f, "Panel1").Visible)
+            Ctl(Of TextBox)(f, "txtNumMonedas").Text = "3"
+            Ctl(Of TextBox)(f, "txtNumMonedas").Text = "2"
+            Dim valores = Todos(f).OfType(Of TextBox)().Where(Function(t) t.Name.StartsWith("ct_moneda_aux")).ToList()
+            Assert.Equal(2, valores.Count)
+            Assert.NotEqual(valores(0).Location, valores(1).Location)
+            valores(0).Text = "3"
+            valores(1).Text = "0.25"
+            Ctl(Of Button)(f, "Button4").PerformClick()
+            Assert.False(Ctl(Of Panel)(f, "Panel2").Visible)
+            Assert.True(Ctl(Of Panel)(f, "Panel1").Visible)
+            Caja(f, 3).Text = "2"
+            Caja(f, 0.25).Text = "4"
+            Assert.Equal(FormatNumber(7, 2), Ctl(Of TextBox)(f, "txt_total").Text)
+            Ctl(Of Button)(f, "Button2").PerformClick()
+            Ctl(Of Button)(f, "Button3").PerformClick()
+            Assert.True(Ctl(Of Panel)(f, "Panel1").Visible)
+        End Using
+    End Sub
+
+    <Fact>
+    Sub LimpiarVaciaElRecuento()
+        PrepararBases()
+        Using f = Principal()
+            Caja(f, 50).Text = "2"
+            Ctl(Of Button)(f, "Button1").PerformClick()
+            Assert.True(Todos(f).OfType(Of TextBox)().Where(Function(t) t.Name.StartsWith("ct_valor_aux")).All(Function(t) t.Text = ""))
+            Assert.Equal("", Ctl(Of TextBox)(f, "txt_total").Text)
+            Ctl(Of Button)(f, "cmd_Salir").PerformClick()
+            Assert.False(f.Visible)
+        End Using
+    End Sub
+
 End Class
