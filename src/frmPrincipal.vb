@@ -519,7 +519,7 @@ Public Class frmPrincipal
         strObservacion = Replace(strObservacion, ";", vbCrLf)
         If Len(cadena) > 0 Then
             If Len(cadena) Mod nlong > 0 Then
-                j = Val((Len(strObservacion) / nlong) + 0.99999)
+                j = Int((Len(strObservacion) / nlong) + 0.99999)
             Else
                 j = Val(Len(strObservacion) / nlong)
             End If

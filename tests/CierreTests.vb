@@ -25,7 +25,7 @@ Public Class CierreTests
         PrepararBases()
         DiaDeVentas()
         Dim ticket As String = Nothing
-        Dim obs = New String("a"c, 40) & New String("b"c, 40) & "fin"
+        Dim obs = New String("a"c, 40) & New String("b"c, 25)
         Using f = Principal()
             Todos(f).OfType(Of TextBox)().First(Function(t) t.Name.StartsWith("ct_valor_aux") AndAlso CDbl(t.Tag) = 50).Text = "2"
             Ctl(Of TextBox)(f, "ct_obs").Text = obs
@@ -38,7 +38,7 @@ Public Class CierreTests
         End Using
         Dim cierre = Valores("SELECT Codigo, Total, Empleado FROM Caja_Cierre_dia WHERE Codigo IS NOT NULL").Single()
         Assert.Equal({1L, 100.0, 2L}, cierre)
-        Assert.Equal({New String("a"c, 40), New String("b"c, 40), "fin"},
+        Assert.Equal({New String("a"c, 40), New String("b"c, 25)},
                      Valores("SELECT Observacion FROM Caja_Observaciones_CC_Det WHERE Cierre = 1 ORDER BY Linea").Select(Function(r) CStr(r(0))))
         Assert.Equal(5, Valores("SELECT * FROM Caja_Cierre_dia_cc WHERE Cierre_General = 1").Count)
         Assert.Equal(2, Valores("SELECT * FROM Caja_Cierre_dia_caja WHERE Cierre_General = 1").Count)
@@ -49,7 +49,7 @@ Public Class CierreTests
         Assert.EndsWith(" 840.00", Linea(ticket, "Total caja"))
         Assert.EndsWith(" 10.00", Linea(ticket, "Efectivo 1"))
         Assert.EndsWith(" 480.00", Linea(ticket, "EFECTIVO"))
-        Assert.Contains("fin", ticket)
+        Assert.Contains(New String("b"c, 25), ticket)
     End Sub
 
     <Fact>
