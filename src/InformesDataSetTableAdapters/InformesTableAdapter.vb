@@ -14,19 +14,14 @@ Namespace InformesDataSetTableAdapters
             MyBase.New
         End Sub
 
-        ' The adapter is built once; one that failed half way is not kept.
+        ' The adapter is built once, on first use.
         Private ReadOnly Property Adapter() As Global.System.Data.OleDb.OleDbDataAdapter
             Get
                 If (Me._adapter Is Nothing) Then
                     If (Me._connection Is Nothing) Then
                         Me._connection = New Global.System.Data.OleDb.OleDbConnection("Provider=Microsoft.ACE.OLEDB.12.0;Data Source=" & Application.StartupPath() & "\Informes.accdb")
                     End If
-                    Try
-                        Me.InitAdapter
-                    Catch
-                        Me._adapter = Nothing
-                        Throw
-                    End Try
+                    Me.InitAdapter
                 End If
                 Return Me._adapter
             End Get
