@@ -65,6 +65,36 @@ Public Class CierreTests
     End Sub
 
     <Fact>
+    Sub ElSelectorMuestraTituloFotoYPinSoloSiLoHay()
+        PrepararBases()
+        Dim carpeta = Path.Combine(Application.StartupPath, "Imagenes", "Usuarios")
+        Directory.CreateDirectory(carpeta)
+        Using foto As New Drawing.Bitmap(8, 8)
+            foto.Save(Path.Combine(carpeta, "ana.png"), Drawing.Imaging.ImageFormat.Png)
+        End Using
+        Dim bd = Abrir()
+        bd.Update_BD_Local("Empleados", "foto_path = ana.png,", "cod = 1")
+        bd.conexion.Close()
+        Dim titulo As String = Nothing, fotos As Integer, pinAna As Boolean, pinLuis As Boolean
+        Using f = Principal()
+            AlAbrir(Of frmSelEmpleado)(Sub(s)
+                                           titulo = Ctl(Of Label)(s, "lblTitulo").Text
+                                           fotos = Todos(s).OfType(Of PictureBox)().Count(Function(p) p.Image IsNot Nothing)
+                                           Pulsar(Todos(s).OfType(Of Label)().First(Function(l) l.Text.StartsWith("Ana")))
+                                           pinAna = Ctl(Of TextBox)(s, "txtPW").Visible
+                                           Pulsar(Todos(s).OfType(Of Label)().First(Function(l) l.Text.StartsWith("Luis")))
+                                           pinLuis = Ctl(Of TextBox)(s, "txtPW").Visible
+                                           Ctl(Of Button)(s, "cmd_Salir").PerformClick()
+                                       End Sub)
+            Ctl(Of Button)(f, "cmdCerrarCaja").PerformClick()
+        End Using
+        Assert.Equal("Seleccione empleado", titulo)
+        Assert.Equal(1, fotos)
+        Assert.False(pinAna)
+        Assert.True(pinLuis)
+    End Sub
+
+    <Fact>
     Sub TercerPinErroneoAborta()
         PrepararBases()
         Dim resultado As DialogResult
