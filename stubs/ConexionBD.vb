@@ -76,8 +76,7 @@ Namespace Global.ConexionBD
         End Function
 
         ' Each value goes in as a parameter converted to its column's type: numbers and dates are read
-        ' in the current culture, and a date is stored as the text 'yyyy-MM-dd HH:mm:ss' (a time
-        ' alone on Access's day 1899-12-30).
+        ' in the current culture (a time alone goes on Access's day 1899-12-30).
         Private Sub AñadirValores(cmd As OleDbCommand, tabla As String, pares As List(Of KeyValuePair(Of String, String)))
             Dim tipos As New Dictionary(Of String, String)(StringComparer.OrdinalIgnoreCase)
             Using lector = New OleDbCommand("PRAGMA table_info('" & tabla.Replace("'", "''") & "')", conexion).ExecuteReader()
@@ -101,7 +100,7 @@ Namespace Global.ConexionBD
             Dim d As Date, n As Double
             If esFecha AndAlso Date.TryParse(texto, cultura, DateTimeStyles.NoCurrentDateDefault, d) Then
                 If d.Date = Date.MinValue Then d = New Date(1899, 12, 30).Add(d.TimeOfDay)
-                Return d.ToString("yyyy-MM-dd HH:mm:ss", CultureInfo.InvariantCulture)
+                Return d
             End If
             If esNumero AndAlso Not esFecha AndAlso Double.TryParse(texto, NumberStyles.Any, cultura, n) Then Return n
             Return texto
