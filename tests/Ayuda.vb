@@ -69,12 +69,32 @@ Module Ayuda
         reloj.Start()
     End Sub
 
-    ' Elige en el selector el empleado cuyo botón empieza por nombre, escribe el PIN y acepta.
+    ' Pulsa en el selector el botón del empleado cuyo texto empieza por nombre.
+    Sub PulsarEmpleado(f As frmSelEmpleado, nombre As String)
+        Pulsar(Todos(f).OfType(Of Label)().First(Function(l) l.Text.StartsWith(nombre)))
+    End Sub
+
+    ' Elige en el selector el empleado, escribe el PIN y acepta.
     Sub ElegirEmpleado(f As frmSelEmpleado, nombre As String, Optional pin As String = "")
-        Dim etiqueta = Todos(f).OfType(Of Label)().First(Function(l) l.Text.StartsWith(nombre))
-        Pulsar(etiqueta)
+        PulsarEmpleado(f, nombre)
         Ctl(Of TextBox)(f, "txtPW").Text = pin
         Ctl(Of Button)(f, "cmd_Aceptar").PerformClick()
+    End Sub
+
+    ' La caja del recuento del valor dado.
+    Function Caja(f As Form, valor As Double) As TextBox
+        Return Todos(f).OfType(Of TextBox)().First(Function(t) t.Name.StartsWith("ct_valor_aux") AndAlso CDbl(t.Tag) = valor)
+    End Function
+
+    ' Ejecuta la acción con la cultura dada y devuelve la de antes.
+    Sub EnCultura(nombre As String, accion As Action)
+        Dim cultura = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo(nombre)
+        Try
+            accion()
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = cultura
+        End Try
     End Sub
 
     Function Todos(c As Control) As IEnumerable(Of Control)

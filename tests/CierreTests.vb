@@ -27,7 +27,7 @@ Public Class CierreTests
         Dim ticket As String = Nothing
         Dim obs = New String("a"c, 40) & New String("b"c, 25)
         Using f = Principal()
-            Todos(f).OfType(Of TextBox)().First(Function(t) t.Name.StartsWith("ct_valor_aux") AndAlso CDbl(t.Tag) = 50).Text = "2"
+            Caja(f, 50).Text = "2"
             Ctl(Of TextBox)(f, "ct_obs").Text = obs
             AlAbrir(Of frmSelEmpleado)(Sub(s) ElegirEmpleado(s, "Luis", "1234"))
             AlAbrir(Of frmTicketPantalla)(Sub(t)
@@ -80,9 +80,9 @@ Public Class CierreTests
             AlAbrir(Of frmSelEmpleado)(Sub(s)
                                            titulo = Ctl(Of Label)(s, "lblTitulo").Text
                                            fotos = Todos(s).OfType(Of PictureBox)().Count(Function(p) p.Image IsNot Nothing)
-                                           Pulsar(Todos(s).OfType(Of Label)().First(Function(l) l.Text.StartsWith("Ana")))
+                                           PulsarEmpleado(s, "Ana")
                                            pinAna = Ctl(Of TextBox)(s, "txtPW").Visible
-                                           Pulsar(Todos(s).OfType(Of Label)().First(Function(l) l.Text.StartsWith("Luis")))
+                                           PulsarEmpleado(s, "Luis")
                                            pinLuis = Ctl(Of TextBox)(s, "txtPW").Visible
                                            Ctl(Of Button)(s, "cmd_Salir").PerformClick()
                                        End Sub)

@@ -1,41 +1,30 @@
-Imports System.Globalization
-Imports System.Threading
-
 ' Las reglas de la capa de datos en que se apoyan los trabajos del programa.
 Public Class DatosTests
 
     <Fact>
     Sub FechaYNumeroEnLaCulturaActualSeEncuentran()
         PrepararBases()
-        Dim cultura = Thread.CurrentThread.CurrentCulture
-        Thread.CurrentThread.CurrentCulture = New CultureInfo("es-ES")
-        Try
-            Dim dia As New Date(2026, 12, 15)
-            Dim bd = Abrir()
-            bd.Insert_BD_Local("Caja_Cierre_dia", "Fecha = " & dia & ",Cantidad = " & 1234.5 & ",Grupo_Pagos_Tarjeta = 1,", "")
-            Dim r = bd.ConsultaBD_DataTableReader("SELECT Cantidad FROM Caja_Cierre_dia WHERE Fecha = #" & dia & "# AND Grupo_Pagos_Tarjeta = 1")
-            Assert.True(r.Read())
-            Assert.Equal(1234.5, r("Cantidad"))
-            r = bd.ConsultaBD_DataTableReader("SELECT COUNT(*) AS n FROM Caja_Cierre_dia WHERE FORMAT(Fecha,'yyyy-mm-dd') = '2026-12-15'")
-            r.Read()
-            Assert.Equal(1L, r("n"))
-            bd.conexion.Close()
-        Finally
-            Thread.CurrentThread.CurrentCulture = cultura
-        End Try
+        EnCultura("es-ES", Sub()
+                Dim dia As New Date(2026, 12, 15)
+                Dim bd = Abrir()
+                bd.Insert_BD_Local("Caja_Cierre_dia", "Fecha = " & dia & ",Cantidad = " & 1234.5 & ",Grupo_Pagos_Tarjeta = 1,", "")
+                Dim r = bd.ConsultaBD_DataTableReader("SELECT Cantidad FROM Caja_Cierre_dia WHERE Fecha = #" & dia & "# AND Grupo_Pagos_Tarjeta = 1")
+                Assert.True(r.Read())
+                Assert.Equal(1234.5, r("Cantidad"))
+                r = bd.ConsultaBD_DataTableReader("SELECT COUNT(*) AS n FROM Caja_Cierre_dia WHERE FORMAT(Fecha,'yyyy-mm-dd') = '2026-12-15'")
+                r.Read()
+                Assert.Equal(1L, r("n"))
+                bd.conexion.Close()
+        End Sub)
     End Sub
 
     <Fact>
     Sub ValoresConComasLleganEnteros()
         PrepararBases()
-        Dim cultura = Thread.CurrentThread.CurrentCulture
-        Thread.CurrentThread.CurrentCulture = New CultureInfo("en-US")
-        Try
-            Filas("Caja_Cierre_dia", "Codigo = 1,Total = 1,234.50,Grupo_Pagos_Tarjeta = 1,")
-            Filas("Caja_Observaciones_CC_Det", "Cierre = 1,Observacion = faltan, al parecer, 5 euros,Linea = 1,")
-        Finally
-            Thread.CurrentThread.CurrentCulture = cultura
-        End Try
+        EnCultura("en-US", Sub()
+                Filas("Caja_Cierre_dia", "Codigo = 1,Total = 1,234.50,Grupo_Pagos_Tarjeta = 1,")
+                Filas("Caja_Observaciones_CC_Det", "Cierre = 1,Observacion = faltan, al parecer, 5 euros,Linea = 1,")
+        End Sub)
         Assert.Equal(1234.5, Valores("SELECT Total FROM Caja_Cierre_dia").Single()(0))
         Assert.Equal({"faltan, al parecer, 5 euros", 1L}, Valores("SELECT Observacion, Linea FROM Caja_Observaciones_CC_Det").Single())
     End Sub

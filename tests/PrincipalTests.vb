@@ -22,10 +22,6 @@ Public Class PrincipalTests
         End Using
     End Sub
 
-    Private Shared Function Caja(f As Form, valor As Double) As TextBox
-        Return Todos(f).OfType(Of TextBox)().First(Function(t) t.Name.StartsWith("ct_valor_aux") AndAlso CDbl(t.Tag) = valor)
-    End Function
-
     <Fact>
     Sub ContarPorValores()
         PrepararBases()
