@@ -86,17 +86,6 @@ Module Ayuda
         Return Todos(f).OfType(Of TextBox)().First(Function(t) t.Name.StartsWith("ct_valor_aux") AndAlso CDbl(t.Tag) = valor)
     End Function
 
-    ' Ejecuta la acción con la cultura dada y devuelve la de antes.
-    Sub EnCultura(nombre As String, accion As Action)
-        Dim cultura = Threading.Thread.CurrentThread.CurrentCulture
-        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo(nombre)
-        Try
-            accion()
-        Finally
-            Threading.Thread.CurrentThread.CurrentCulture = cultura
-        End Try
-    End Sub
-
     Function Todos(c As Control) As IEnumerable(Of Control)
         Return c.Controls.Cast(Of Control)().SelectMany(Function(h) {h}.Concat(Todos(h)))
     End Function
