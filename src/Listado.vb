@@ -80,7 +80,7 @@ Public Class Listado
         consulta = consulta.Replace(bd_campo_valor_aux, bd_campo_valor_aux3)
         readerDatosNegocio = bd.ConsultaBD_DataTableReader(consulta)
         If readerDatosNegocio.Read Then
-            nombre_negocio_documento = readerDatosNegocio(bd_field_valor_licencia)
+            nombre_negocio_documento = IIf(IsDBNull(readerDatosNegocio(bd_field_valor_licencia)), "", readerDatosNegocio(bd_field_valor_licencia))
         End If
         readerDatosNegocio.Close()
     End Sub
@@ -532,7 +532,7 @@ Public Class Listado
                 item += Mid(texto, inicio, ancho - 1) & ticket_continua_linea
                 inicio = ancho
                 While inicio < texto.Length
-                    If texto.Substring(inicio).Length > ancho Then
+                    If texto.Substring(inicio - 1).Length > ancho Then
                         item += Mid(texto, inicio, ancho - 1) & ticket_continua_linea
                         inicio += ancho - 1
                     Else

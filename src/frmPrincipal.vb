@@ -187,7 +187,7 @@ Public Class frmPrincipal
                 txt_aux.Name = "ct_valor_aux" & numControles_Aux
                 txt_aux.Text = ""
                 txt_aux.Font = Me.txtTipo_Aux.Font
-                txt_aux.Tag = CDbl(valor_aux)
+                txt_aux.Tag = If(IsNumeric(valor_aux), CDbl(valor_aux), 1)
                 Panel1.Controls.Add(txt_aux)
                 txt_aux.Location = Me.txtTipo_Aux.Location
                 If (numControles_Aux > 1) Then
@@ -316,6 +316,7 @@ Public Class frmPrincipal
             End If
             numControles_Aux += 1
         End While
+        bd.GrabacionBD("COMMIT TRANSACTION")
 
         Call cerrarControlesCC()
         Panel2.Visible = False
@@ -326,12 +327,14 @@ Public Class frmPrincipal
     Private Sub Button1_Click(sender As System.Object, e As System.EventArgs) Handles Button1.Click
         Dim rowsaffect As Integer = bd.GrabacionBD("BEGIN TRANSACTION")
         Call cerrarControlesCC()
+        bd.GrabacionBD("COMMIT TRANSACTION")
     End Sub
 
     'Carga la caja inicial del día
     Public Sub CargarCajaInicial()
-        Dim consultaCajaInicial As String = "SELECT Cantidad FROM Caja_Cierre_dia WHERE Fecha = #" & Date.Now.Date & "# AND Grupo_Pagos_Tarjeta = " & nombreGrupoPagos
-        Dim dtrRst As DataTableReader = bd.ConsultaBD_DataTableReader(consultaCajaInicial)
+        Dim consultaCajaInicial As New DataTable
+        consultaCajaInicial.Load(OrdenConValores("SELECT Cantidad FROM Caja_Cierre_dia WHERE Fecha = ? AND Grupo_Pagos_Tarjeta = ?", Date.Now.Date, nombreGrupoPagos).ExecuteReader())
+        Dim dtrRst As DataTableReader = consultaCajaInicial.CreateDataReader()
         If dtrRst.Read Then
             ct_inicial.Text = FormatNumber(dtrRst("Cantidad"), numDecimalesEnteros, TriState.True, TriState.False, TriState.True)
         Else
@@ -486,13 +489,14 @@ Public Class frmPrincipal
 
     'Guarda o actualiza la caja inicial del día
     Public Sub GuardarCajaInicial(ByVal codigoEmp As Long, ByVal importe As Double)
-        Dim dtrRst As DataTableReader = bd.ConsultaBD_DataTableReader("SELECT Cantidad FROM Caja_Cierre_dia WHERE Fecha = #" & Date.Now.Date & "# AND Grupo_Pagos_Tarjeta = " & nombreGrupoPagos & " ")
+        Dim consultaCaja As New DataTable
+        consultaCaja.Load(OrdenConValores("SELECT Cantidad FROM Caja_Cierre_dia WHERE Fecha = ? AND Grupo_Pagos_Tarjeta = ?", Date.Now.Date, nombreGrupoPagos).ExecuteReader())
+        Dim dtrRst As DataTableReader = consultaCaja.CreateDataReader()
 
         If dtrRst.Read Then
-            Dim cadUpdate As String = "Hora = " & Date.Now.ToShortTimeString & ","
-            cadUpdate = cadUpdate & "Empleado = " & codigoEmp & ","
-            cadUpdate = cadUpdate & "Cantidad = " & importe & ","
-            bd.Update_BD_Local("Caja_Cierre_dia", cadUpdate, "Fecha = #" & Date.Now.Date & "# AND Grupo_Pagos_Tarjeta = " & nombreGrupoPagos & " ")
+            'La hora sola va en el día 0 de Access, como la graba el alta
+            OrdenConValores("UPDATE Caja_Cierre_dia SET Hora = ?, Empleado = ?, Cantidad = ? WHERE Fecha = ? AND Grupo_Pagos_Tarjeta = ?",
+                            Date.FromOADate(CDate(Date.Now.ToShortTimeString).TimeOfDay.TotalDays), codigoEmp, importe, Date.Now.Date, nombreGrupoPagos).ExecuteNonQuery()
         Else
             Dim cadInsert As String = "Fecha = " & Date.Now.Date & ","
             cadInsert = cadInsert & "Hora = " & Date.Now.ToShortTimeString & ","
@@ -518,7 +522,7 @@ Public Class frmPrincipal
         strObservacion = Replace(cadena, ";", vbCrLf)  'ahora el resto lo uno al mismo enter
         strObservacion = Replace(strObservacion, ";", vbCrLf)
         If Len(cadena) > 0 Then
-            If Len(cadena) Mod nlong > 0 Then
+            If Len(strObservacion) Mod nlong > 0 Then
                 j = Int((Len(strObservacion) / nlong) + 0.99999)
             Else
                 j = Val(Len(strObservacion) / nlong)
@@ -567,25 +571,20 @@ Public Class frmPrincipal
 
         GuardarObservacion(codigoEmp, codObsMax, ct_obs.Text)
 
-        bd.Update_BD_Local("Caja_Cierre_dia_cc",
-                           "Cierre_General = " & codObsMax & ",",
-                           "Grupo_Pagos_Tarjeta = " & nombreGrupoPagos & " AND FORMAT(Fecha,'yyyy-mm-dd') = '" & Format(Date.Now, "yyyy-MM-dd") & "'")
+        OrdenConValores("UPDATE Caja_Cierre_dia_cc SET Cierre_General = ? WHERE Grupo_Pagos_Tarjeta = ? AND FORMAT(Fecha,'yyyy-mm-dd') = ?",
+                        codObsMax, nombreGrupoPagos, Format(Date.Now, "yyyy-MM-dd")).ExecuteNonQuery()
 
-        bd.Update_BD_Local("Caja_Cierre_dia_caja",
-                           "Cierre_General = " & codObsMax & ",",
-                           "Grupo_Pagos_Tarjeta = " & nombreGrupoPagos & " AND FORMAT(Fecha,'yyyy-mm-dd') = '" & Format(Date.Now, "yyyy-MM-dd") & "'")
+        OrdenConValores("UPDATE Caja_Cierre_dia_caja SET Cierre_General = ? WHERE Grupo_Pagos_Tarjeta = ? AND FORMAT(Fecha,'yyyy-mm-dd') = ?",
+                        codObsMax, nombreGrupoPagos, Format(Date.Now, "yyyy-MM-dd")).ExecuteNonQuery()
 
-        bd.Update_BD_Local("Caja_Cierre_dia_tarjetas",
-                           "Cierre_General = " & codObsMax & ",",
-                           "Grupo_Pagos_Tarjeta = " & nombreGrupoPagos & " AND FORMAT(Fecha,'yyyy-mm-dd') = '" & Format(Date.Now, "yyyy-MM-dd") & "'")
+        OrdenConValores("UPDATE Caja_Cierre_dia_tarjetas SET Cierre_General = ? WHERE Grupo_Pagos_Tarjeta = ? AND FORMAT(Fecha,'yyyy-mm-dd') = ?",
+                        codObsMax, nombreGrupoPagos, Format(Date.Now, "yyyy-MM-dd")).ExecuteNonQuery()
 
-        bd.Update_BD_Local("Caja_Cierre_dia_e_commerce",
-                           "Cierre_General = " & codObsMax & ",",
-                           "Grupo_Pagos = " & nombreGrupoPagos & " AND FORMAT(FechaHora,'yyyy-mm-dd') = '" & Format(Date.Now, "yyyy-MM-dd") & "'")
+        OrdenConValores("UPDATE Caja_Cierre_dia_e_commerce SET Cierre_General = ? WHERE Grupo_Pagos = ? AND FORMAT(FechaHora,'yyyy-mm-dd') = ?",
+                        codObsMax, nombreGrupoPagos, Format(Date.Now, "yyyy-MM-dd")).ExecuteNonQuery()
 
-        bd.Update_BD_Local("Caja_Cierre_dia_e_recuento",
-                           "Cierre_General = " & codObsMax & ",",
-                           "Grupo_Pagos_Tarjeta = " & nombreGrupoPagos & " AND FORMAT(Fecha,'yyyy-mm-dd') = '" & Format(Date.Now, "yyyy-MM-dd") & "'")
+        OrdenConValores("UPDATE Caja_Cierre_dia_e_recuento SET Cierre_General = ? WHERE Grupo_Pagos_Tarjeta = ? AND FORMAT(Fecha,'yyyy-mm-dd') = ?",
+                        codObsMax, nombreGrupoPagos, Format(Date.Now, "yyyy-MM-dd")).ExecuteNonQuery()
 
         Return codObsMax
     End Function
@@ -718,7 +717,7 @@ Public Class frmPrincipal
     Public Overloads Shared ReadOnly Property Instance(_bd As ConexionBD.ConexionBD, _ut As Utilidades.Utilidades1, _empAcceso As PermisosEmpleado.PermisosEmpleado) As frmPrincipal
         Get
 
-            If (_actualizacion Is Nothing) Then
+            If (_actualizacion Is Nothing) OrElse _actualizacion.IsDisposed Then
                 _actualizacion = New frmPrincipal(_bd, _ut, _empAcceso)
             Else
                 _actualizacion.Activate()
@@ -775,6 +774,21 @@ Public Class frmPrincipal
 #End Region
 
 #Region "CONECTIONES ABIERTAS"
+    'Orden sobre la base principal con sus valores como parámetros (?), en el orden en que aparecen
+    Private Function OrdenConValores(sql As String, ParamArray valores() As Object) As OleDbCommand
+        Dim orden As New OleDbCommand(sql, conex)
+        For Each valor As Object In valores
+            orden.Parameters.AddWithValue("?", valor)
+        Next
+        Return orden
+    End Function
+
+    'La conexión de informes se cierra con el formulario
+    Protected Overrides Sub Dispose(disposing As Boolean)
+        If disposing AndAlso cconex IsNot Nothing Then cconex.Close()
+        MyBase.Dispose(disposing)
+    End Sub
+
     Public Sub AbroConexionInformes()
         Dim Cadconexinf As String
         Cadconexinf = "Provider=Microsoft.ACE.OLEDB.12.0;Data Source=" & Application.StartupPath() & "\Informes.accdb"

@@ -160,8 +160,8 @@ Public Class frmSelEmpleado
             Else
 
                 ' numColor counts every row, including rows with their own colour, so the fallback
-                ' colour follows the row position and repeats every 20 rows.
-                Dim colDef = numColor Mod 20 ' Obtenemos una color predeterminado y lo asignamos al boton
+                ' colour follows the row position and repeats every 4 rows, the colours of AsignarColor.
+                Dim colDef = numColor Mod 4 ' Obtenemos una color predeterminado y lo asignamos al boton
                 objPanel_Empleado.ColorBoton = AsignarColor(colDef)
 
             End If
@@ -349,7 +349,7 @@ Public Class frmSelEmpleado
 
 #End Region
     Private Sub lblNomEmpleado_Paint(sender As Object, e As PaintEventArgs) Handles lblNomEmpleado.Paint, Label1.Paint, Label2.Paint
-        sender.ForeColor = Color.Transparent
+        sender.ForeColor = Color.White
         sender.BackColor = Color.Black
     End Sub
 

@@ -95,6 +95,10 @@ Namespace Global.System.Data.OleDb
             Return p
         End Function
 
+        Public Function AddWithValue(nombre As String, valor As Object) As OleDbParameter
+            Return Add(New OleDbParameter(nombre, OleDbType.VarWChar, 0, ParameterDirection.Input, 0, 0, nombre, DataRowVersion.Current, False, valor))
+        End Function
+
         Default Public ReadOnly Property Item(indice As Integer) As OleDbParameter
             Get
                 Return lista(indice)

@@ -75,7 +75,7 @@ Public Class CierreTests
         Dim bd = Abrir()
         bd.Update_BD_Local("Empleados", "foto_path = ana.png,", "cod = 1")
         bd.conexion.Close()
-        Dim titulo As String = Nothing, fotos As Integer, pinAna As Boolean, pinLuis As Boolean
+        Dim titulo As String = Nothing, fotos As Integer, pinAna As Boolean, pinLuis As Boolean, legible As Boolean
         Using f = Principal()
             AlAbrir(Of frmSelEmpleado)(Sub(s)
                                            titulo = Ctl(Of Label)(s, "lblTitulo").Text
@@ -84,6 +84,9 @@ Public Class CierreTests
                                            pinAna = Ctl(Of TextBox)(s, "txtPW").Visible
                                            PulsarEmpleado(s, "Luis")
                                            pinLuis = Ctl(Of TextBox)(s, "txtPW").Visible
+                                           Dim nombre = Ctl(Of Label)(s, "lblNomEmpleado")
+                                           nombre.Refresh()
+                                           legible = nombre.ForeColor.A = 255 AndAlso nombre.ForeColor.ToArgb() <> nombre.BackColor.ToArgb()
                                            Ctl(Of Button)(s, "cmd_Salir").PerformClick()
                                        End Sub)
             Ctl(Of Button)(f, "cmdCerrarCaja").PerformClick()
@@ -92,6 +95,7 @@ Public Class CierreTests
         Assert.Equal(1, fotos)
         Assert.False(pinAna)
         Assert.True(pinLuis)
+        Assert.True(legible)
     End Sub
 
     <Fact>
@@ -125,6 +129,7 @@ Public Class CierreTests
         File.Delete(impresora)
         Dim bd = Abrir()
         bd.Update_BD_Local("Licencia_Actualizado", "valor_aux = " & impresora & ",", "id_licencia = 1")
+        bd.GrabacionBD("UPDATE Licencia_Actualizado SET valor_aux3 = NULL")
         bd.conexion.Close()
         Dim ticket As String = Nothing
         Using f = Principal()

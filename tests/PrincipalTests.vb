@@ -42,6 +42,20 @@ Public Class PrincipalTests
     End Sub
 
     <Fact>
+    Sub SinValoresCuentaLaListaBasica()
+        PrepararBases()
+        Dim bd = Abrir()
+        bd.GrabacionBD("DELETE FROM TiposCC_Aux_cc")
+        bd.conexion.Close()
+        Using f = Principal()
+            Assert.Equal("EFECTIVO", Ctl(Of Label)(f, "lbl_valor_aux0").Text)
+            Ctl(Of TextBox)(f, "ct_valor_aux0").Text = "5"
+            Ctl(Of TextBox)(f, "ct_valor_aux1").Text = "3"
+            Assert.Equal(FormatNumber(8, 2), Ctl(Of TextBox)(f, "txt_total").Text)
+        End Using
+    End Sub
+
+    <Fact>
     Sub MonedasNuevasGananSuCaja()
         PrepararBases()
         Using f = Principal()
@@ -56,6 +70,8 @@ Public Class PrincipalTests
             valores(0).Text = "3"
             valores(1).Text = "0.25"
             Ctl(Of Button)(f, "Button4").PerformClick()
+            ' Grabadas para todos: otra conexión las ve
+            Assert.Equal(17, Ayuda.Valores("SELECT * FROM TiposCC_Aux_cc").Count)
             Assert.False(Ctl(Of Panel)(f, "Panel2").Visible)
             Assert.True(Ctl(Of Panel)(f, "Panel1").Visible)
             Caja(f, 3).Text = "2"
@@ -77,6 +93,21 @@ Public Class PrincipalTests
             Assert.Equal("", Ctl(Of TextBox)(f, "txt_total").Text)
             Ctl(Of Button)(f, "cmd_Salir").PerformClick()
             Assert.False(f.Visible)
+            Dim informes As Object = GetType(frmPrincipal).GetField("cconex", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f)
+            Assert.Equal(ConnectionState.Closed, informes.State)
+        End Using
+    End Sub
+
+    <Fact>
+    Sub LaInstanciaCerradaSeCreaDeNuevo()
+        PrepararBases()
+        Dim bd = Abrir()
+        Dim ut As New Utilidades.Utilidades1(bd.conexion, "", "", "POS58", Application.StartupPath)
+        Dim f = frmPrincipal.Instance(bd, ut, Nothing)
+        f.Show()
+        f.Close()
+        Using g = frmPrincipal.Instance(bd, ut, Nothing)
+            Assert.False(g.IsDisposed)
         End Using
     End Sub
 
