@@ -332,9 +332,7 @@ Public Class frmPrincipal
 
     'Carga la caja inicial del día
     Public Sub CargarCajaInicial()
-        Dim consultaCajaInicial As New DataTable
-        consultaCajaInicial.Load(OrdenConValores("SELECT Cantidad FROM Caja_Cierre_dia WHERE Fecha = ? AND Grupo_Pagos_Tarjeta = ?", Date.Now.Date, nombreGrupoPagos).ExecuteReader())
-        Dim dtrRst As DataTableReader = consultaCajaInicial.CreateDataReader()
+        Dim dtrRst As DataTableReader = ConsultaConValores("SELECT Cantidad FROM Caja_Cierre_dia WHERE Fecha = ? AND Grupo_Pagos_Tarjeta = ?", Date.Now.Date, nombreGrupoPagos)
         If dtrRst.Read Then
             ct_inicial.Text = FormatNumber(dtrRst("Cantidad"), numDecimalesEnteros, TriState.True, TriState.False, TriState.True)
         Else
@@ -489,9 +487,7 @@ Public Class frmPrincipal
 
     'Guarda o actualiza la caja inicial del día
     Public Sub GuardarCajaInicial(ByVal codigoEmp As Long, ByVal importe As Double)
-        Dim consultaCaja As New DataTable
-        consultaCaja.Load(OrdenConValores("SELECT Cantidad FROM Caja_Cierre_dia WHERE Fecha = ? AND Grupo_Pagos_Tarjeta = ?", Date.Now.Date, nombreGrupoPagos).ExecuteReader())
-        Dim dtrRst As DataTableReader = consultaCaja.CreateDataReader()
+        Dim dtrRst As DataTableReader = ConsultaConValores("SELECT Cantidad FROM Caja_Cierre_dia WHERE Fecha = ? AND Grupo_Pagos_Tarjeta = ?", Date.Now.Date, nombreGrupoPagos)
 
         If dtrRst.Read Then
             'La hora sola va en el día 0 de Access, como la graba el alta
@@ -781,6 +777,13 @@ Public Class frmPrincipal
             orden.Parameters.AddWithValue("?", valor)
         Next
         Return orden
+    End Function
+
+    'Las filas de la consulta con valores, leídas enteras como las de ConsultaBD_DataTableReader
+    Private Function ConsultaConValores(sql As String, ParamArray valores() As Object) As DataTableReader
+        Dim tabla As New DataTable
+        tabla.Load(OrdenConValores(sql, valores).ExecuteReader())
+        Return tabla.CreateDataReader()
     End Function
 
     'La conexión de informes se cierra con el formulario
