@@ -17,11 +17,11 @@ Public Class Listado
     Dim fch_hasta As Date
     Dim Visible_Boton_Imprimir As Boolean
     Dim num_cierre As Long = 0
-    Dim num_lineas_cabecera As Integer = 0
-    Dim rutaImagenTeleTicket As String = ""
+    Dim id_terminal As Integer = 0
+    Dim impresora_ticket As String = ""
     Dim nombre_negocio_documento As String = ""
     Dim num_columnas As Integer = 0
-    Dim impresora_ticket As String = ""
+    Dim secuencia_corte As String = ""
     Dim rutaImagenVisualization As String = ""
     Dim num_decimales As Integer = 0
     Dim cadena_abrir As String = ""
@@ -58,21 +58,21 @@ Public Class Listado
         Dim procesador As String = _ut.proc
         readerDatosNegocio = bd.ConsultaBD_DataTableReader(bd_select_licencia_actualizado_by_disco_proc & disco & procesador & bd_field_valor_right)
         If readerDatosNegocio.Read Then
-            num_lineas_cabecera = readerDatosNegocio(bd_field_id_licencia)
+            id_terminal = readerDatosNegocio(bd_field_id_licencia)
         End If
         readerDatosNegocio.Close()
 
 
-        ' num_lineas_cabecera holds the licence id matched by disk and processor and is used as
-        ' the terminal id in every report query. It stays 0 when no licence row matches.
-        Dim consulta As String = bd_select_licencia_actualizado & num_lineas_cabecera & bd_field_valor_right
+        ' id_terminal is the licence id matched by disk and processor, the terminal of every report
+        ' query. It stays 0 when no licence row matches.
+        Dim consulta As String = bd_select_licencia_actualizado & id_terminal & bd_field_valor_right
         readerDatosNegocio = bd.ConsultaBD_DataTableReader(consulta)
         If readerDatosNegocio.Read Then
-            rutaImagenTeleTicket = IIf(IsDBNull(readerDatosNegocio(bd_field_valor_licencia)), "", readerDatosNegocio(bd_field_valor_licencia))
+            impresora_ticket = IIf(IsDBNull(readerDatosNegocio(bd_field_valor_licencia)), "", readerDatosNegocio(bd_field_valor_licencia))
             ' When the column is null, the ticket width falls back to
             ' bd_select_licencia_actualizado_default_val.
             num_columnas = IIf(IsDBNull(readerDatosNegocio(bd_field_valor_aux_licencia)), bd_select_licencia_actualizado_default_val, readerDatosNegocio(bd_field_valor_aux_licencia))
-            impresora_ticket = IIf(IsDBNull(readerDatosNegocio(bd_field_valor_aux2)), "", readerDatosNegocio(bd_field_valor_aux2))
+            secuencia_corte = IIf(IsDBNull(readerDatosNegocio(bd_field_valor_aux2)), "", readerDatosNegocio(bd_field_valor_aux2))
             rutaImagenVisualization = IIf(IsDBNull(readerDatosNegocio(bd_field_valor_aux4)), "", readerDatosNegocio(bd_field_valor_aux4))
         End If
         ' Reuses the same query with one field name swapped, to read the document business name
@@ -142,8 +142,8 @@ Public Class Listado
         Dim frm As frmTicketPantalla
         ' cadena_abrir is read only after the worker has ended, so the ticket text is complete.
         ' Image path and printer come from this instance's own constructor.
-        frm = New frmTicketPantalla(caj_dia_gen.cadena_abrir, rutaImagenTeleTicket, impresora_ticket)
-        Dim DialogResult As DialogResult = frm.ShowDialog()
+        frm = New frmTicketPantalla(caj_dia_gen.cadena_abrir, impresora_ticket, secuencia_corte)
+        frm.ShowDialog()
     End Sub
 
     Private Sub proCrearListadoCajaDiariaGeneralFormatoTicket()
@@ -172,7 +172,7 @@ Public Class Listado
         cadenaTicket += ticket_informe
         cadenaTicket += bd_enter
         cadenaTicket = cadenaTicket & ticket_num_caja & num_cierre & bd_enter
-        cadenaTicket = cadenaTicket & ticket_clientes & num_lineas_cabecera & bd_enter
+        cadenaTicket = cadenaTicket & ticket_clientes & id_terminal & bd_enter
         cadenaTicket = cadenaTicket & ticket_fecha_desde & fch_desde.ToShortDateString & bd_enter
 
         Dim reader As DataTableReader
@@ -197,7 +197,7 @@ Public Class Listado
         Dim importe As Double = 0
         Dim num_efectivo As Integer = 0
         Dim total_efectivo As Double = 0
-        sql = bd_select_caja_diaria_unidad & num_cierre & bd_and_terminal & num_lineas_cabecera & bd_condicion_efectivo
+        sql = bd_select_caja_diaria_unidad & num_cierre & bd_and_terminal & id_terminal & bd_condicion_efectivo
         reader = bd.ConsultaBD_DataTableReader(sql)
         If reader.Read Then
             importe = IIf(IsDBNull(reader(bd_campo_total_efectivo)), 0, reader(bd_campo_total_efectivo))
@@ -209,7 +209,7 @@ Public Class Listado
         End If
         Dim num_dev_efectivo As Integer = 0
         Dim total_dev_efectivo As Double = 0
-        sql = bd_select_caja_diaria_unidad_dev & num_cierre & bd_and_terminal_dev & num_lineas_cabecera & bd_condicion_dev_efectivo
+        sql = bd_select_caja_diaria_unidad_dev & num_cierre & bd_and_terminal_dev & id_terminal & bd_condicion_dev_efectivo
         reader = bd.ConsultaBD_DataTableReader(sql)
         If reader.Read Then
             importe = IIf(IsDBNull(reader(bd_campo_total_efectivo)), 0, reader(bd_campo_total_efectivo))
@@ -225,7 +225,7 @@ Public Class Listado
             cadenaTicket += ticket_item_dev_efectivo
             If num_dev_efectivo > 0 Then cadenaTicket = cadenaTicket & linea_importe(num_dev_efectivo, "", FormatNumber(total_dev_efectivo, num_decimales, c_false, c_false, c_false), num_columnas) & bd_enter
         End If
-        sql = bd_select_caja_diaria_general & num_cierre & bd_and_terminal_general & num_lineas_cabecera & bd_condicion_efectivo
+        sql = bd_select_caja_diaria_general & num_cierre & bd_and_terminal_general & id_terminal & bd_condicion_efectivo
         reader = bd.ConsultaBD_DataTableReader(sql)
         If reader.Read Then
             Dim total_general_efectivo As Double = 0
@@ -240,7 +240,7 @@ Public Class Listado
         importe = 0
         Dim num_tarjeta As Integer = 0
         Dim total_tarjeta As Double = 0
-        sql = bd_select_caja_diaria_unidad_tarjeta & num_cierre & bd_and_terminal_tarjeta & num_lineas_cabecera & bd_condicion_tarjeta
+        sql = bd_select_caja_diaria_unidad_tarjeta & num_cierre & bd_and_terminal_tarjeta & id_terminal & bd_condicion_tarjeta
         reader = bd.ConsultaBD_DataTableReader(sql)
         If reader.Read Then
             importe = IIf(IsDBNull(reader(bd_campo_total_efectivo)), 0, reader(bd_campo_total_efectivo))
@@ -250,7 +250,7 @@ Public Class Listado
         End If
         Dim num_dev_tarjeta As Integer = 0
         Dim total_dev_tarjeta As Double = 0
-        sql = bd_select_caja_diaria_unidad_dev & num_cierre & bd_and_terminal_dev & num_lineas_cabecera & bd_condicion_dev_tarjeta
+        sql = bd_select_caja_diaria_unidad_dev & num_cierre & bd_and_terminal_dev & id_terminal & bd_condicion_dev_tarjeta
         reader = bd.ConsultaBD_DataTableReader(sql)
         If reader.Read Then
             importe = IIf(IsDBNull(reader(bd_campo_total_efectivo)), 0, reader(bd_campo_total_efectivo))
@@ -265,7 +265,7 @@ Public Class Listado
             ' Card refunds are printed negated, while total_caja subtracts the positive amount.
             If num_dev_tarjeta > 0 Then cadenaTicket = cadenaTicket & linea_importe(num_dev_tarjeta, "", FormatNumber(-total_dev_tarjeta, num_decimales, c_false, c_false, c_false), num_columnas) & bd_enter
         End If
-        sql = bd_select_caja_diaria_general_tarjeta & num_cierre & bd_and_terminal_general_tarjeta & num_lineas_cabecera & bd_condicion_tarjeta
+        sql = bd_select_caja_diaria_general_tarjeta & num_cierre & bd_and_terminal_general_tarjeta & id_terminal & bd_condicion_tarjeta
         reader = bd.ConsultaBD_DataTableReader(sql)
         If reader.Read Then
             Dim total_general_tarjeta As Double = 0
@@ -280,7 +280,7 @@ Public Class Listado
         Dim total_otros As Double = 0
         ' Other methods reuse the card query with a different condition and take their count from
         ' the tickets field instead of the clients field.
-        sql = bd_select_caja_diaria_unidad_tarjeta & num_cierre & bd_and_terminal_tarjeta & num_lineas_cabecera & bd_condicion_otros
+        sql = bd_select_caja_diaria_unidad_tarjeta & num_cierre & bd_and_terminal_tarjeta & id_terminal & bd_condicion_otros
         reader = bd.ConsultaBD_DataTableReader(sql)
         If reader.Read Then
             importe = IIf(IsDBNull(reader(bd_campo_total_efectivo)), 0, reader(bd_campo_total_efectivo))
@@ -290,7 +290,7 @@ Public Class Listado
         End If
         Dim num_dev_otros As Integer = 0
         Dim total_dev_otros As Double = 0
-        sql = bd_select_caja_diaria_unidad_dev & num_cierre & bd_and_terminal_dev & num_lineas_cabecera & bd_condicion_dev_otros
+        sql = bd_select_caja_diaria_unidad_dev & num_cierre & bd_and_terminal_dev & id_terminal & bd_condicion_dev_otros
         reader = bd.ConsultaBD_DataTableReader(sql)
         If reader.Read Then
             importe = IIf(IsDBNull(reader(bd_campo_total_efectivo)), 0, reader(bd_campo_total_efectivo))
@@ -304,7 +304,7 @@ Public Class Listado
             cadenaTicket += ticket_item_dev_otros
             If num_dev_otros > 0 Then cadenaTicket = cadenaTicket & linea_importe(num_dev_otros, "", FormatNumber(-total_dev_otros, num_decimales, c_false, c_false, c_false), num_columnas) & bd_enter
         End If
-        sql = bd_select_caja_diaria_general_tarjeta & num_cierre & bd_and_terminal_general_tarjeta & num_lineas_cabecera & bd_condicion_otros
+        sql = bd_select_caja_diaria_general_tarjeta & num_cierre & bd_and_terminal_general_tarjeta & id_terminal & bd_condicion_otros
         reader = bd.ConsultaBD_DataTableReader(sql)
         If reader.Read Then
             Dim total_general_otros As Double = 0
@@ -320,7 +320,7 @@ Public Class Listado
         If dif_otros > 0 Then cadenaTicket = cadenaTicket & linea_importe(ticket_dif_otros & num_dif_otros, "", FormatNumber(dif_otros, num_decimales, c_false, c_false, c_false), num_columnas) & bd_enter
 
         ' Totales por forma de pago
-        sql = bd_select_formas_pago & num_cierre & bd_and_terminal & num_lineas_cabecera & bd_condicion_formas_pago
+        sql = bd_select_formas_pago & num_cierre & bd_and_terminal & id_terminal & bd_condicion_formas_pago
         reader = bd.ConsultaBD_DataTableReader(sql)
         While reader.Read
             ' Amounts are merged across the three payment-method queries by method name. A name
@@ -331,7 +331,7 @@ Public Class Listado
                 dicFPG(reader(bd_field_valor)) = dicFPG(reader(bd_field_valor)) + reader(bd_campo_total_efectivo)
             End If
         End While
-        sql = bd_select_formas_pago_tarjeta & num_cierre & bd_and_terminal_tarjeta & num_lineas_cabecera & bd_condicion_formas_pago_tarjeta
+        sql = bd_select_formas_pago_tarjeta & num_cierre & bd_and_terminal_tarjeta & id_terminal & bd_condicion_formas_pago_tarjeta
         reader = bd.ConsultaBD_DataTableReader(sql)
         While reader.Read
             If dicFPG.Keys.Contains(CStr(reader(bd_field_valor))) = False Then
@@ -340,7 +340,7 @@ Public Class Listado
                 dicFPG(reader(bd_field_valor)) = dicFPG(reader(bd_field_valor)) + reader(bd_campo_total_efectivo)
             End If
         End While
-        sql = bd_select_formas_pago_tarjeta & num_cierre & bd_and_terminal_tarjeta & num_lineas_cabecera & bd_condicion_formas_pago_otros
+        sql = bd_select_formas_pago_tarjeta & num_cierre & bd_and_terminal_tarjeta & id_terminal & bd_condicion_formas_pago_otros
         reader = bd.ConsultaBD_DataTableReader(sql)
         While reader.Read
             If dicFPG.Keys.Contains(CStr(reader(bd_field_valor))) = False Then
@@ -351,14 +351,14 @@ Public Class Listado
         End While
 
         ' Fondo de caja
-        sql = bd_select_fondo_caja & Format(fch_desde, formato_fecha_sql) & bd_and_terminal_fecha & num_lineas_cabecera & bd_and_num_cierre & num_cierre
+        sql = bd_select_fondo_caja & Format(fch_desde, formato_fecha_sql) & bd_and_terminal_fecha & id_terminal & bd_and_num_cierre & num_cierre
         reader = bd.ConsultaBD_DataTableReader(sql)
         If reader.Read Then
             If IsDBNull(reader(bd_campo_importe)) = False Then fondo_caja = reader(bd_campo_importe)
         End If
 
         ' Retiradas
-        sql = bd_select_retiradas & Format(fch_desde, formato_fecha_sql) & bd_and_id_terminal & num_lineas_cabecera & bd_field_valor_right
+        sql = bd_select_retiradas & Format(fch_desde, formato_fecha_sql) & bd_and_id_terminal & id_terminal & bd_field_valor_right
         reader = bd.ConsultaBD_DataTableReader(sql)
         If reader.Read Then
             If IsDBNull(reader(bd_campo_total_retiradas)) = False Then total_retiradas = reader(bd_campo_total_retiradas)
@@ -371,7 +371,7 @@ Public Class Listado
 
         ' Vales
         Dim total_vales As Double = 0
-        sql = bd_select_caja_diaria_unidad_dev & num_cierre & bd_and_terminal_vales & num_lineas_cabecera & bd_condicion_vales
+        sql = bd_select_caja_diaria_unidad_dev & num_cierre & bd_and_terminal_vales & id_terminal & bd_condicion_vales
         reader = bd.ConsultaBD_DataTableReader(sql)
         If reader.Read Then total_vales = IIf(IsDBNull(reader(bd_campo_total_efectivo)), 0, reader(bd_campo_total_efectivo))
 
@@ -416,7 +416,7 @@ Public Class Listado
     End Sub
 
 
-    Private Function est_ima(texto As String, ancho As Integer) As String
+    Private Function centrar_texto(texto As String, ancho As Integer) As String
         Dim item As String = ""
         Dim tamaño As Integer = texto.Length
         ' Text longer than ancho is cut to its first ancho characters.
@@ -440,7 +440,7 @@ Public Class Listado
         ' Text at or beyond the width keeps its rightmost ancho characters, so "12345.67" at width
         ' 6 becomes "345.67". Shorter text is left-padded, and the loop only ends if
         ' ticket_espacio is non-empty.
-        If (texto.Length < ancho) = False Then
+        If texto.Length >= ancho Then
             Dim ini As Integer = texto.Length - ancho
             item = texto.Substring(ini)
         ElseIf texto.Length < ancho Then
@@ -453,7 +453,7 @@ Public Class Listado
     End Function
     Private Function linea_centrada(texto As String, extra As String, importe As Double, ancho As Integer) As String
         Dim item As String
-        item = est_ima(IIf(texto = ticcen, ticket_espacio, texto), num_lin_columns)
+        item = centrar_texto(IIf(texto = ticcen, ticket_espacio, texto), num_lin_columns)
         item += extra
         If item.Length > ancho Then
             item = Mid(item, 1, ancho)
@@ -472,7 +472,7 @@ Public Class Listado
         item = Mid(extra, 1, num_lin_ini_der) & item
         ' ancho must be at least the length of the amount part, or Mid receives a negative length
         ' and throws. Shorter text is padded and longer text cut to fill the rest of the line.
-        If (texto.Length > ancho - item.Length) = False Then
+        If texto.Length <= ancho - item.Length Then
             While texto.Length < ancho - item.Length
                 texto += ticket_espacio
             End While
@@ -488,7 +488,7 @@ Public Class Listado
         ' width.
         importe_st = ticket_prefijo_importe & importe_st
         Dim nombre As String = ticket_sangria & texto
-        If (nombre.Length > ancho - importe_st.Length) = False Then
+        If nombre.Length <= ancho - importe_st.Length Then
             While nombre.Length < ancho - importe_st.Length
                 nombre += ticket_espacio
             End While
@@ -507,7 +507,7 @@ Public Class Listado
             importe_st = ticket_espacio & importe_st
         End While
         Dim nombre As String = ticket_sangria & texto
-        If (nombre.Length > ancho - importe_st.Length) = False Then
+        If nombre.Length <= ancho - importe_st.Length Then
             While nombre.Length < ancho - importe_st.Length
                 nombre += ticket_espacio
             End While
@@ -574,7 +574,7 @@ Public Class Listado
         Dim importe As Double = 0
         Dim num_line As Integer = 0
         Dim imp_ut As Double = 0
-        Dim sql As String = bd_select_caja_diaria_unidad & num_cierre & bd_and_terminal & num_lineas_cabecera & bd_condicion_efectivo
+        Dim sql As String = bd_select_caja_diaria_unidad & num_cierre & bd_and_terminal & id_terminal & bd_condicion_efectivo
         Dim reader2 As DataTableReader = bd.ConsultaBD_DataTableReader(sql)
         If reader2.Read Then
             importe = IIf(IsDBNull(reader2(bd_campo_total_efectivo)), 0, reader2(bd_campo_total_efectivo))
