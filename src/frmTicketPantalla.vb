@@ -81,16 +81,13 @@ Public Class frmTicketPantalla
 
         End If
 
-        If (UBound(Split(secuencia, " ")) < 4) = False Then
+        If UBound(Split(secuencia, " ")) >= 4 Then
 
             sec5 = Split(secuencia, " ")(4)
 
         End If
 
-        Dim nImpresora As String = impresora
-
-        Dim cadenaImpresion() As String
-        ReDim cadenaImpresion(4)
+        Dim cadenaImpresion(4) As String
 
         ' Each token is read as a decimal code, so "10 20 30 40 50" sends the characters with
         ' codes 10, 20, 30, 40 and 50.
@@ -101,7 +98,7 @@ Public Class frmTicketPantalla
         cadenaImpresion(4) = Chr(CInt(Val(sec5)))
 
         ' Exactly five characters always go out; a token left unset goes out as Chr(0).
-        RawPrinterHelper.SendStringToPrinter(nImpresora, String.Concat(cadenaImpresion))
+        RawPrinterHelper.SendStringToPrinter(impresora, String.Concat(cadenaImpresion))
 
     End Sub
 
