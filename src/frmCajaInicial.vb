@@ -47,7 +47,7 @@ Public Class frmCajaInicial
         red = New Redimensionar.Redimensionar
         red.CambiarTamaño(Me, Me.Width, Me.Height, Screen.PrimaryScreen.WorkingArea.Width, Screen.PrimaryScreen.WorkingArea.Height)
         coloreado = New Redimensionar.Colorear(conexion, discoNum, proc)
-        coloreado.ColorearFormulario(CType(Me, Form))
+        coloreado.ColorearFormulario(Me)
     End Sub
     Private Sub dameColores()
         ' Matched case-insensitively against the connection string.

@@ -96,8 +96,7 @@ Public Class frmPrincipal
         'Si existe el manual de la pantalla lo abrimos
         If System.IO.File.Exists(System.Windows.Forms.Application.StartupPath & "\Manual\" & LCase(Replace(lblTitulo.Text, " ", "")) & ".pdf") Then
 
-            Dim x As Process
-            x = Process.Start(System.Windows.Forms.Application.StartupPath & "\Manual\" & LCase(Replace(lblTitulo.Text, " ", "")) & ".pdf")
+            Process.Start(System.Windows.Forms.Application.StartupPath & "\Manual\" & LCase(Replace(lblTitulo.Text, " ", "")) & ".pdf")
 
         End If
 
@@ -244,8 +243,7 @@ Public Class frmPrincipal
     End Sub
 
     Private Sub inicializo_Panel_Valores_Aux_Dinero(numControlesAux_Iniciales As Integer)
-        Dim index_aux As Integer = 1
-        For index_aux = 0 To numControlesAux_Iniciales - 1
+        For index_aux As Integer = 0 To numControlesAux_Iniciales - 1
             Dim lblValor_Aux As New Label
             lblValor_Aux.Name = "lbl_moneda_aux" & index_aux
             lblValor_Aux.Text = "x " & index_aux + 1
@@ -304,7 +302,7 @@ Public Class frmPrincipal
     End Sub
 
     Private Sub Button4_Click(sender As System.Object, e As System.EventArgs) Handles Button4.Click
-        Dim rowsaffect As Integer = bd.GrabacionBD("BEGIN TRANSACTION")
+        bd.GrabacionBD("BEGIN TRANSACTION")
 
         Dim numControles_Aux As Integer = 0
         While Me.Controls.Find("ct_moneda_aux" & numControles_Aux, True).Count > 0
@@ -325,7 +323,7 @@ Public Class frmPrincipal
     End Sub
 
     Private Sub Button1_Click(sender As System.Object, e As System.EventArgs) Handles Button1.Click
-        Dim rowsaffect As Integer = bd.GrabacionBD("BEGIN TRANSACTION")
+        bd.GrabacionBD("BEGIN TRANSACTION")
         Call cerrarControlesCC()
         bd.GrabacionBD("COMMIT TRANSACTION")
     End Sub
@@ -499,7 +497,7 @@ Public Class frmPrincipal
             cadInsert = cadInsert & "Empleado = " & codigoEmp & ","
             cadInsert = cadInsert & "Cantidad = " & importe & ","
             cadInsert = cadInsert & "Grupo_Pagos_Tarjeta = " & nombreGrupoPagos & ","
-            Dim rowsaffect As Integer = bd.Insert_BD_Local("Caja_Cierre_dia", cadInsert, "")
+            bd.Insert_BD_Local("Caja_Cierre_dia", cadInsert, "")
         End If
     End Sub
 
@@ -530,7 +528,7 @@ Public Class frmPrincipal
                 strInsert = strInsert & "Fecha = " & Date.Now & ","
                 strInsert = strInsert & "Observacion = " & Trim(Mid(strObservacion, nlong * i + 1, nlong)) & ","
                 strInsert = strInsert & "Linea = " & (i + 1) & ","
-                Dim rowsaffect As Integer = bd.Insert_BD_Local("Caja_Observaciones_CC_Det", strInsert, "")
+                bd.Insert_BD_Local("Caja_Observaciones_CC_Det", strInsert, "")
             Next i
 
         End If
@@ -561,7 +559,7 @@ Public Class frmPrincipal
         strInsert = strInsert & "Total = " & txt_total.Text & ","
         strInsert = strInsert & "Empleado = " & codEmpleado & ","
         strInsert = strInsert & "Grupo_Pagos_Tarjeta = " & nombreGrupoPagos & ","
-        Dim rowsaffect As Integer = bd.Insert_BD_Local("Caja_Cierre_dia", strInsert, "")
+        bd.Insert_BD_Local("Caja_Cierre_dia", strInsert, "")
 
         Dim codigoEmp As Long = codigoEmpleado()
 
@@ -586,8 +584,7 @@ Public Class frmPrincipal
     End Function
 
     Private Sub focus_Valor_Aux_Dinero(sender As Object, e As EventArgs) Handles Me.Shown
-        Dim Txt_Aux As TextBox = Me.Controls.Find("txtNumMonedas", True)(0)
-        Txt_Aux.Focus()
+        txtNumMonedas.Focus()
     End Sub
 
     Private Sub VerLibroRecepcion(sender As Object, e As EventArgs)
@@ -606,7 +603,7 @@ Public Class frmPrincipal
 
 #Region "Recuento"
 
-    Private Sub ct_recuento_TextChanged_1(sender As Object, e As EventArgs) Handles txt_total.TextChanged
+    Private Sub txt_total_TextChanged(sender As Object, e As EventArgs) Handles txt_total.TextChanged
         ct_recuento.Text = txt_total.Text
         Dim tarjeta As Double = 0.0
         Dim efectivo As Double = 0.0
@@ -706,7 +703,7 @@ Public Class frmPrincipal
     Private ColorFoco As Color
     Private colorNoFoco As Color
     Private colorBordeSalir As Color
-    Private formAltPos As Color
+    Private colorLetra As Color
 #End Region
 
 #Region "Instancia inicial"
@@ -740,13 +737,13 @@ Public Class frmPrincipal
 
             bAceptaLetras = True
 
-            formAltPos = colores_aux.Obtenercolorletra
+            colorLetra = colores_aux.Obtenercolorletra
             colorBordeSalir = cmd_Salir.FlatAppearance.BorderColor
             ColorFoco = colores_aux.ObtenerColor_Foco
             colorNoFoco = colores_aux.ObtenercolorTextBox
         ElseIf UCase(bd.conexion.ConnectionString).Contains("\ASPSOLNOVO.ACCDB") Then
 
-            formAltPos = colores_aux.Obtenercolorletra
+            colorLetra = colores_aux.Obtenercolorletra
             colorBordeSalir = cmd_Salir.FlatAppearance.BorderColor
             ColorFoco = colores_aux.ObtenerColor_Foco
             colorNoFoco = colores_aux.ObtenercolorTextBox
@@ -755,7 +752,7 @@ Public Class frmPrincipal
 
             bAceptaLetras = True
 
-            formAltPos = colores_aux.Obtenercolorletra
+            colorLetra = colores_aux.Obtenercolorletra
             colorBordeSalir = cmd_Salir.FlatAppearance.BorderColor
             ColorFoco = colores_aux.ObtenerColor_Foco
             colorNoFoco = colores_aux.ObtenercolorTextBox
