@@ -12,7 +12,7 @@ Public Class frmCajaInicial
     Dim espintD As Double
     Dim ModoAcceso As String
     Dim salirVacio As String
-    Dim conInicial As String
+    Dim cadComparExistencia As String
     Dim colorClaro As Color
     Dim colorOscuro As Color
     Private clase_bd As ConexionBD.ConexionBD
@@ -27,7 +27,7 @@ Public Class frmCajaInicial
         conexion = clase_bd.conexion
         discoNum = _ut.disco_num
         proc = _ut.proc
-        conInicial = discoNum & proc
+        cadComparExistencia = discoNum & proc
         ' Replaces the default of 3 before any keystroke is checked.
         numdecimales = _numdecimales
         ' Agregue cualquier inicialización después de la llamada a InitializeComponent().

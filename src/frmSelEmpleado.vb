@@ -18,7 +18,7 @@ Public Class frmSelEmpleado
     Dim nomServidor As Double
     Dim puerto As Double
 
-    Dim coneccionBD As String
+    Dim cadComparExistencia As String
     Dim dias As String
     Dim conexProc As String
     ''' <summary>
@@ -47,7 +47,7 @@ Public Class frmSelEmpleado
         disco = _ut.disco_num
         proc = _ut.proc
 
-        coneccionBD = disco & proc
+        cadComparExistencia = disco & proc
         lanzarPrincipal()
 
     End Sub
@@ -123,7 +123,7 @@ Public Class frmSelEmpleado
         End If
     End Sub
 
-    Private Function actualizarTitulo2(tituloSeccion As Integer) As String
+    Private Function actualizarTituloSeccion(tituloSeccion As Integer) As String
         Dim nombreCategoria = ""
         Dim consultaCategoria = bd.ConsultaBD_DataTableReader("SELECT nombre FROM permisosSecciones WHERE id_seccion = " & tituloSeccion)
         If consultaCategoria.Read Then
@@ -227,7 +227,7 @@ Public Class frmSelEmpleado
                 ' employee does not reset the count. The first two misses show a message; the
                 ' third closes the form with Abort.
                 If conteoIntentos < 2 Then
-                    MsgBox("Conraseña incorrecta", MsgBoxStyle.OkOnly + 16, "Aviso")
+                    MsgBox("Conraseña incorrecta", MsgBoxStyle.OkOnly + MsgBoxStyle.Critical, "Aviso")
                     conteoIntentos = conteoIntentos + 1
                 Else
                     Me.DialogResult = Windows.Forms.DialogResult.Abort
@@ -238,8 +238,7 @@ Public Class frmSelEmpleado
     End Sub
 
     Private Sub OnObjPanelClickBoton(ByVal sender As Object, ByVal obj As Object)
-        Dim objPanel As New ObjetoPanel
-        objPanel = obj
+        Dim objPanel As ObjetoPanel = obj
 
         Dim Empleado As Empleado = objPanel.Valor
 
@@ -271,7 +270,7 @@ Public Class frmSelEmpleado
 
     Private Sub txtPW_KeyPress(sender As Object, e As KeyPressEventArgs) Handles txtPW.KeyPress
         ' Enter in the PIN box acts the same as pressing Accept.
-        If e.KeyChar = Convert.ToChar(13) Then
+        If e.KeyChar = Convert.ToChar(Keys.Enter) Then
             cmd_Aceptar_Click(cmd_Aceptar, Nothing)
         End If
     End Sub
@@ -356,6 +355,6 @@ Public Class frmSelEmpleado
 #End Region
 
     Private Sub frmSelEmpleado_Shown(sender As Object, e As EventArgs) Handles Me.Shown
-        Dim enfocado = txtPW.Focus
+        txtPW.Focus()
     End Sub
 End Class
