@@ -443,7 +443,7 @@ Public Class Listado
         If texto.Length >= ancho Then
             Dim ini As Integer = texto.Length - ancho
             item = texto.Substring(ini)
-        ElseIf texto.Length < ancho Then
+        Else
             item = texto
             While item.Length < ancho
                 item = ticket_espacio & item
